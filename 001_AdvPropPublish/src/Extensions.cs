@@ -1,17 +1,11 @@
 using System;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
-using SolidEdgeFrameworkSupport;
-using SolidEdgeFramework;
 using System.Reflection;
-using SolidEdgePart;
-using SolidEdgeAssembly;
-using SolidEdgeConstants;
-using SolidEdgeDraft;
 
 namespace AdvPropPublish
 {
-	sealed class Extensions
+	sealed class ExtensionsEnum
 	{
 		//http://stackoverflow.com/questions/17775537/get-the-properties-name-that-includes-attribute
 		internal static string GetEnumDescription(Enum EnumConstant)
