@@ -2,26 +2,19 @@ Imports LanreBex
 Imports LanreBex.VALRETIA.SolidEdge.Model
 
 Public Class TolTablePreferencesTests
-    Private Shared Function StoredValue(sheet As SolidEdgeDraft_VALRETIA.Sheet) As String
-        Return New SEAttributes With {.AttributeListName = "PBUSETools"}.GetAttributeByName(sheet, "TolTableAttr")
-    End Function
-
-    Private Shared Sub Store(sheet As SolidEdgeDraft_VALRETIA.Sheet, value As String)
-        Dim attrs As New SEAttributes With {.AttributeListName = "PBUSETools"}
-        attrs.SetAttributeByName(sheet, "TolTableAttr", value)
-    End Sub
+    Private ReadOnly attrs As New SEAttributes With {.AttributeListName = "PBUSETools"}
 
     <Fact>
     Public Sub SaveStoresXmlOnSheetAndReplacesIt()
         Dim sheet As New SolidEdgeDraft_VALRETIA.Sheet
         Dim prefs As New TolTablePreferences With {.RundenMass = 5}
         prefs.SavePasTabAttributes(sheet)
-        Assert.Contains("<RundenMass>5</RundenMass>", StoredValue(sheet))
+        Assert.Contains("<RundenMass>5</RundenMass>", attrs.GetAttributeByName(sheet, "TolTableAttr"))
 
         prefs.RundenMass = 7
         TolTablePreferences.SavePasTabAttributes(sheet, prefs)
         Assert.Equal(1, sheet.AttributeSets("PBUSETools").Count)
-        Assert.Contains("<RundenMass>7</RundenMass>", StoredValue(sheet))
+        Assert.Contains("<RundenMass>7</RundenMass>", attrs.GetAttributeByName(sheet, "TolTableAttr"))
 
         TolTablePreferences.SavePasTabAttributes(Nothing, prefs)
     End Sub
@@ -43,17 +36,17 @@ Public Class TolTablePreferencesTests
         Dim sheet As New SolidEdgeDraft_VALRETIA.Sheet
         Assert.Null(TolTablePreferences.ReadPasTabAttributes(sheet))
 
-        Store(sheet, "<Other />")
+        attrs.SetAttributeByName(sheet, "TolTableAttr", "<Other />")
         Assert.Null(TolTablePreferences.ReadPasTabAttributes(sheet))
 
-        Store(sheet, "")
+        attrs.SetAttributeByName(sheet, "TolTableAttr", "")
         Assert.Equal(New TolTablePreferences().RundenMass, TolTablePreferences.ReadPasTabAttributes(sheet).RundenMass)
     End Sub
 
     <Fact>
     Public Sub ReadUpgradesPreviousFormat()
         Dim sheet As New SolidEdgeDraft_VALRETIA.Sheet
-        Store(sheet, "<TolTablePreferences0><LineHeight>0.008</LineHeight><RundenMass>1</RundenMass><TabellenForm>Limits</TabellenForm></TolTablePreferences0>")
+        attrs.SetAttributeByName(sheet, "TolTableAttr", "<TolTablePreferences0><LineHeight>0.008</LineHeight><RundenMass>1</RundenMass><TabellenForm>Limits</TabellenForm></TolTablePreferences0>")
 
         Dim read = TolTablePreferences.ReadPasTabAttributes(sheet)
         Assert.Equal(0.008, read.CellHeight)

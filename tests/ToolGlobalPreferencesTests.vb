@@ -3,10 +3,6 @@ Imports System.Threading
 Imports VALRETIA.SETool.Tool11
 
 Public Class ToolGlobalPreferencesTests
-    Private Shared Function StartPoint(prefs As ToolGlobalPreferences, size As ToolGlobalPreferences.PaperSize) As ToolGlobalPreferences.PaperSizeStartPoint
-        Return prefs.StartPos.Find(Function(p) p.SizeName = size)
-    End Function
-
     <Fact>
     Public Sub UpgradeCarriesPreviousValues()
         Dim lists = Enumerable.Range(1, 5).Select(Function(i) New List(Of String) From {"entry" & i}).ToArray()
@@ -19,7 +15,7 @@ Public Class ToolGlobalPreferencesTests
             .PosX_A4_L = 0.11, .PosY_A4_L = 0.12, .PosX_A4_P = 0.21, .PosY_A4_P = 0.22, .PosX_A3 = 0.31, .PosY_A3 = 0.32,
             .PosX_A2 = 0.41, .PosY_A2 = 0.42, .PosX_A1 = 0.51, .PosY_A1 = 0.52, .PosX_A0 = 0.61, .PosY_A0 = 0.62}
         Dim prefs As New ToolGlobalPreferences
-        prefs.StartPos.Remove(StartPoint(prefs, ToolGlobalPreferences.PaperSize.IsoA2Wide))
+        prefs.StartPos.Remove(prefs.StartPos.LookupByPaperSize(ToolGlobalPreferences.PaperSize.IsoA2Wide))
 
         prefs.UpgradeFromPreviousVersion(oldPrefs)
 
@@ -35,9 +31,9 @@ Public Class ToolGlobalPreferencesTests
         Dim positions = New ToolGlobalPreferences.PaperSize() {
             ToolGlobalPreferences.PaperSize.IsoA4Wide, ToolGlobalPreferences.PaperSize.IsoA4Tall, ToolGlobalPreferences.PaperSize.IsoA3Wide,
             ToolGlobalPreferences.PaperSize.IsoA1Wide, ToolGlobalPreferences.PaperSize.IsoA0Wide}.
-            SelectMany(Function(size) {StartPoint(prefs, size).StartX, StartPoint(prefs, size).StartY})
+            Select(Function(size) prefs.StartPos.LookupByPaperSize(size)).SelectMany(Function(point) {point.StartX, point.StartY})
         Assert.Equal({0.11, 0.12, 0.21, 0.22, 0.31, 0.32, 0.51, 0.52, 0.61, 0.62}, positions)
-        Assert.Null(StartPoint(prefs, ToolGlobalPreferences.PaperSize.IsoA2Wide))
+        Assert.Null(prefs.StartPos.LookupByPaperSize(ToolGlobalPreferences.PaperSize.IsoA2Wide))
         Assert.Equal(1, prefs.FilePrefsVersion)
     End Sub
 
@@ -47,7 +43,7 @@ Public Class ToolGlobalPreferencesTests
         Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         Try
             Dim prefs As New ToolGlobalPreferences
-            Assert.Equal("IsoA4Wide: x=0.087, y=0.1", StartPoint(prefs, ToolGlobalPreferences.PaperSize.IsoA4Wide).ToString())
+            Assert.Equal("IsoA4Wide: x=0.087, y=0.1", prefs.StartPos.LookupByPaperSize(ToolGlobalPreferences.PaperSize.IsoA4Wide).ToString())
         Finally
             Thread.CurrentThread.CurrentCulture = culture
         End Try
