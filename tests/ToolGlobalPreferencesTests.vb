@@ -35,6 +35,14 @@ Public Class ToolGlobalPreferencesTests
         Assert.Equal({0.11, 0.12, 0.21, 0.22, 0.31, 0.32, 0.51, 0.52, 0.61, 0.62}, positions)
         Assert.Null(prefs.StartPos.LookupByPaperSize(ToolGlobalPreferences.PaperSize.IsoA2Wide))
         Assert.Equal(1, prefs.FilePrefsVersion)
+
+        Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(ToolGlobalPreferences))
+        Dim saved As New IO.StringWriter
+        serializer.Serialize(saved, prefs)
+        Dim loaded = CType(serializer.Deserialize(New IO.StringReader(saved.ToString())), ToolGlobalPreferences)
+        Assert.Equal(1, loaded.FilePrefsVersion)
+        Assert.Equal(lists(0), loaded.ListProductionMethod)
+        Assert.Equal(prefs.StartPos.Select(Function(point) point.ToString()), loaded.StartPos.Select(Function(point) point.ToString()))
     End Sub
 
     <Fact>

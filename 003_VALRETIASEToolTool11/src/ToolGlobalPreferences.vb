@@ -151,7 +151,7 @@ Public Class ToolGlobalPreferences
 	''' when it goes well it is set to 1 after the translation.
 	''' </summary>
 	<Category("Class")> _
-	<DefaultValue(1)> _
+	<DefaultValue(0)> _
 	<DisplayName("FilePrefsVersion")> _
 	<Description("Version of these preferences = 1, do NOT change")>
 	Public Property FilePrefsVersion() As Integer
@@ -252,6 +252,7 @@ Public Class ToolGlobalPreferences
 	<DisplayName("ListProductionMethod")> _
 	<Description("List of Production method values, can be dual language (lang1/lang2)")> _
 	<Editor("System.Windows.Forms.Design.StringCollectionEditor,System.Design, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", GetType(System.Drawing.Design.UITypeEditor))> _
+	<XmlIgnore()> _
 	Public Property ListProductionMethod() As List(Of String)
 		Get
 			Return _ListProductionMethod
@@ -261,11 +262,28 @@ Public Class ToolGlobalPreferences
 		End Set
 	End Property
 
+	''' <summary>
+	''' XmlSerializer fills a List property by adding to the one the getter returns, which here
+	''' already holds the defaults. An array is read whole and handed to the setter instead, so
+	''' each list is saved and read through an array property like this one.
+	''' </summary>
+	<Browsable(False)> _
+	<XmlArray("ListProductionMethod")> _
+	Public Property ListProductionMethodXml() As String()
+		Get
+			Return _ListProductionMethod?.ToArray()
+		End Get
+		Set(ByVal value As String())
+			_ListProductionMethod = New List(Of String)(value)
+		End Set
+	End Property
+
 	Private _ListSurfaceRoughness As List(Of String) = New List(Of String) From {"Ra 0,8", "Ra 1,6", "Ra 3,2", "Ra 6,3", "Ra 12,5"}
 	<Category("ValueLists")> _
 	<DisplayName("ListSurfaceRoughness")> _
 	<Description("List of Surface roughness values (Ra, Rz, Nx ...)")> _
 	<Editor("System.Windows.Forms.Design.StringCollectionEditor,System.Design, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", GetType(System.Drawing.Design.UITypeEditor))> _
+	<XmlIgnore()> _
 	Public Property ListSurfaceRoughness() As List(Of String)
 		Get
 			Return _ListSurfaceRoughness
@@ -275,17 +293,40 @@ Public Class ToolGlobalPreferences
 		End Set
 	End Property
 
+	<Browsable(False)> _
+	<XmlArray("ListSurfaceRoughness")> _
+	Public Property ListSurfaceRoughnessXml() As String()
+		Get
+			Return _ListSurfaceRoughness?.ToArray()
+		End Get
+		Set(ByVal value As String())
+			_ListSurfaceRoughness = New List(Of String)(value)
+		End Set
+	End Property
+
 	Private _ListPlaceholderDefinitions As List(Of String) = New List(Of String) From {"Rz10", "(x)Ra6.3"}
 	<Category("ValueLists")> _
 	<DisplayName("ListPlaceholderDefinitions")> _
 	<Description("List of Values for placeholder symbols, use for placeholders x,y,z... (list)")> _
 	<Editor("System.Windows.Forms.Design.StringCollectionEditor,System.Design, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", GetType(System.Drawing.Design.UITypeEditor))> _
+	<XmlIgnore()> _
 	Public Property ListPlaceholderDefinitions() As List(Of String)
 		Get
 			Return _ListPlaceholderDefinitions
 		End Get
 		Set(ByVal value As List(Of String))
 			_ListPlaceholderDefinitions = value
+		End Set
+	End Property
+
+	<Browsable(False)> _
+	<XmlArray("ListPlaceholderDefinitions")> _
+	Public Property ListPlaceholderDefinitionsXml() As String()
+		Get
+			Return _ListPlaceholderDefinitions?.ToArray()
+		End Get
+		Set(ByVal value As String())
+			_ListPlaceholderDefinitions = New List(Of String)(value)
 		End Set
 	End Property
 
@@ -299,6 +340,7 @@ Public Class ToolGlobalPreferences
 	<DisplayName("ListSurfaceRoughnessExcludes")> _
 	<Description("Exclude list of symbols with this roughness, Regular Expressions can be used")> _
 	<Editor("System.Windows.Forms.Design.StringCollectionEditor,System.Design, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", GetType(System.Drawing.Design.UITypeEditor))> _
+	<XmlIgnore()> _
 	Public Property ListSurfaceRoughnessExcludes() As List(Of String)
 		Get
 			Return _ListSurfaceRoughnessExcludes
@@ -308,17 +350,40 @@ Public Class ToolGlobalPreferences
 		End Set
 	End Property
 
+	<Browsable(False)> _
+	<XmlArray("ListSurfaceRoughnessExcludes")> _
+	Public Property ListSurfaceRoughnessExcludesXml() As String()
+		Get
+			Return _ListSurfaceRoughnessExcludes?.ToArray()
+		End Get
+		Set(ByVal value As String())
+			_ListSurfaceRoughnessExcludes = New List(Of String)(value)
+		End Set
+	End Property
+
 	Private _ListProductionMethodExcludes As List(Of String) = New List(Of String) From {"Lackiert"}
 	<Category("Filter")> _
 	<DisplayName("ListProductionMethodExcludes")> _
 	<Description("Exclude symbols with this production method, Regular Expressions can be used")> _
 	<Editor("System.Windows.Forms.Design.StringCollectionEditor,System.Design, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", GetType(System.Drawing.Design.UITypeEditor))> _
+	<XmlIgnore()> _
 	Public Property ListProductionMethodExcludes() As List(Of String)
 		Get
 			Return _ListProductionMethodExcludes
 		End Get
 		Set(ByVal value As List(Of String))
 			_ListProductionMethodExcludes = value
+		End Set
+	End Property
+
+	<Browsable(False)> _
+	<XmlArray("ListProductionMethodExcludes")> _
+	Public Property ListProductionMethodExcludesXml() As String()
+		Get
+			Return _ListProductionMethodExcludes?.ToArray()
+		End Get
+		Set(ByVal value As String())
+			_ListProductionMethodExcludes = New List(Of String)(value)
 		End Set
 	End Property
 
@@ -441,18 +506,30 @@ Public Class ToolGlobalPreferences
 	New PaperSizeStartPoint With {.SizeName = ToolGlobalPreferences.PaperSize.IsoA4Tall, .StartX = 0, .StartY = 0.1}
   }
 	''' <summary>
-	''' DisplayName changes only the grid label. The XML element name comes from the property
-	''' name, so renaming the property breaks reading saved files.
+	''' DisplayName changes only the grid label. The XML element name comes from the XmlArray
+	''' attribute of StartPosXml, so changing that name breaks reading saved files.
 	''' </summary>
 	<Category("Position")> _
 	<Description("List of start position per paper size of the sheet (Unit is m)")> _
 	<DisplayName("Positions")> _
+	<XmlIgnore()> _
 	Public Property StartPos() As List(Of PaperSizeStartPoint)
 		Get
 			Return _StartPos
 		End Get
 		Set(ByVal value As List(Of PaperSizeStartPoint))
 			_StartPos = value
+		End Set
+	End Property
+
+	<Browsable(False)> _
+	<XmlArray("StartPos")> _
+	Public Property StartPosXml() As PaperSizeStartPoint()
+		Get
+			Return _StartPos?.ToArray()
+		End Get
+		Set(ByVal value As PaperSizeStartPoint())
+			_StartPos = New List(Of PaperSizeStartPoint)(value)
 		End Set
 	End Property
 
