@@ -25,7 +25,7 @@ namespace AdvPropPublish
 		{
 			// EnumConstant only supplies the enum type; its own value is ignored.
 			var result = Enum.GetValues(EnumConstant.GetType());
-			for(int x = 0, loopTo = (int)(result.Length - 1); x <= loopTo; x++)
+			for(int x = 0; x < result.Length; x++)
 			{
 				// The comparison is case-sensitive and culture-aware, and the first match in value
 				// order wins.
@@ -41,7 +41,7 @@ namespace AdvPropPublish
 		internal static bool HasEnumDescription(Enum EnumConstant, string Descr)
 		{
 			var result = Enum.GetValues(EnumConstant.GetType());
-			for(int x = 0, loopTo = (int)(result.Length - 1); x <= loopTo; x++)
+			for(int x = 0; x < result.Length; x++)
 			{
 				if(string.Compare(GetEnumDescription((Enum)result.GetValue(x)), Descr, false) == 0)
 				{
